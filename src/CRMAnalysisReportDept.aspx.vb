@@ -227,7 +227,7 @@ Partial Class CRM_CRMAnalysisReportDept
             If dtstringto.Trim.Length > 0 Then dtto = Convert.ToDateTime(dtstringto, stringFormat)
             If dtstringto.Trim.Length <= 0 Then objgen.ConvertToDate(ToDt, dtto, "dd/MM/yyyy")
 
-            DT = dt1.GetDeptIssueDetl(dtfrom, ToDt, Dept)
+            DT = dt1.GetDeptIssueDetl(dtfrom, dtto, Dept)
 
             If Not IsNothing(DT) Then
                 If DT.Rows.Count > 0 Then
@@ -281,7 +281,7 @@ Partial Class CRM_CRMAnalysisReportDept
             If dtstringto.Trim.Length > 0 Then dtto = Convert.ToDateTime(dtstringto, stringFormat)
             If dtstringto.Trim.Length <= 0 Then objgen.ConvertToDate(ToDt, dtto, "dd/MM/yyyy")
 
-            DT = dt1.GetDeptGroupDetl(FromDt, ToDt, Dept)
+            DT = dt1.GetDeptGroupDetl(dtfrom, dtto, Dept)
 
             If Not IsNothing(DT) Then
                 If DT.Rows.Count > 0 Then

@@ -116,7 +116,7 @@ Public Class crm_crmanalysisreportdept_aspx
         ' Children render in the order they are added, so moving a stylesheet changes which rules
         ' take precedence.
         parser.AddParsedSubObject(jqueryUiLink)
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 443, True))
+        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 169, True))
         blueStyleLink = __BuildControl__control4()
         parser.AddParsedSubObject(blueStyleLink)
         formsStyleLink = __BuildControl__control5()
@@ -138,9 +138,9 @@ Public Class crm_crmanalysisreportdept_aspx
         title = __BuildControl__control10()
         parser.AddParsedSubObject(title)
         ' Resource literals are read by offset and length from one shared block and must stay
-        ' contiguous: 0+443 = 443, 443+8000 = 8443, and the body continues at 8443+427 = 8870.
+        ' contiguous: 0+169 = 169, 169+2289 = 2458, and the body continues at 2458+221 = 2679.
         ' Editing markup without updating these numbers renders the wrong slice.
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(443, 8000, True))
+        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(169, 2289, True))
         Return head
     End Function
 
@@ -227,9 +227,9 @@ Public Class crm_crmanalysisreportdept_aspx
         Dim fromInput, toInput As System.Web.UI.HtmlControls.HtmlInputText
         Dim deptDiv, homeDiv As System.Web.UI.HtmlControls.HtmlGenericControl
         Dim parser As System.Web.UI.IParserAccessor = __ctrl
-        ' Starts at 8443, exactly where the head's last literal ends, and covers 427 characters up
-        ' to 8870, where the next one begins.
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8443, 427, True))
+        ' Starts at 2458, exactly where the head's last literal ends, and covers 221 characters up
+        ' to 2679, where the next one begins.
+        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2458, 221, True))
         fromInput = __BuildControltxtDtFrom()
         parser.AddParsedSubObject(fromInput)
         parser.AddParsedSubObject(New System.Web.UI.LiteralControl("   " & vbCrLf & vbCrLf & "                      </td>" & vbCrLf & "                      <td style=""width:10%; text-align:center;"">To : </td>" & vbCrLf & "                      <td style=""width:15%;"">"))
@@ -239,7 +239,7 @@ Public Class crm_crmanalysisreportdept_aspx
         parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "                      </td>" & vbCrLf & "                      <td style=""width:10%; text-align:center;"">Dept</td>" & vbCrLf & "                      <td style=""width:25%; padding-right:5px;""> " & vbCrLf & "                          "))
         deptDiv = __BuildControlDivddltop()
         parser.AddParsedSubObject(deptDiv)
-        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8870, 359, True))
+        parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2679, 280, True))
         homeDiv = __BuildControlDivHome()
         parser.AddParsedSubObject(homeDiv)
         parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf & vbCrLf & "                 "))
