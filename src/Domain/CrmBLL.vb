@@ -14,7 +14,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
         Public Function GetDeptGraphAll(ByVal FromDt As Date, ByVal ToDt As Date) As DataTable
             Return Query("SELECT d.GRDESC, " & StatusCounts &
                          "FROM DEPT d LEFT JOIN COMPLAINT c ON c.GRCODE = d.GRCODE AND " & InRange &
-                         " GROUP BY d.GRCODE, d.GRDESC ORDER BY d.GRDESC", FromDt, ToDt, Nothing)
+                         " GROUP BY d.GRCODE, d.GRDESC ORDER BY d.GRDESC", FromDt, ToDt)
         End Function
 
         Public Function GetDeptStatusReport(ByVal FromDt As Date, ByVal ToDt As Date, ByVal Dept As String) As DataTable
@@ -36,10 +36,10 @@ Namespace Cylaza.Sysatro.CAS.Domain
         ''' <summary>The choices of a drop-down list: ddlcode and ddlvalue; "Dept" lists the departments.</summary>
         Public Function Getddl(ByVal type As String) As DataTable
             If type <> "Dept" Then Return New DataTable
-            Return Query("SELECT GRCODE AS ddlcode, GRDESC AS ddlvalue FROM DEPT ORDER BY GRDESC", Date.MinValue, Date.MinValue, Nothing)
+            Return Query("SELECT GRCODE AS ddlcode, GRDESC AS ddlvalue FROM DEPT ORDER BY GRDESC")
         End Function
 
-        Private Function Query(ByVal sql As String, ByVal FromDt As Date, ByVal ToDt As Date, ByVal Dept As String) As DataTable
+        Private Function Query(ByVal sql As String, Optional ByVal FromDt As Date = Nothing, Optional ByVal ToDt As Date = Nothing, Optional ByVal Dept As String = Nothing) As DataTable
             Dim table As New DataTable
             Using con As New SqliteConnection(ConfigurationManager.ConnectionStrings("CRM").ConnectionString),
                   cmd As New SqliteCommand(sql, con)
