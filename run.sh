@@ -60,6 +60,7 @@ CONF
 build
 if [ "${1:-}" != test ]; then
     serve site "${PORT:-8080}"
+    exit
 fi
 
 port=${TEST_PORT:-8081}
