@@ -53,7 +53,7 @@ Partial Class CRM_CRMAnalysisReportDept
         Dim objSb As New StringBuilder
         objSb.Clear()
         objSb.Append("<div id='DivGraph1' class='LGShadow AddDivCRM DivDisplay MRTLATM' style='width:95.5% !important;'>")
-        objSb.Append("<h3 style='color:#546C90; background-color:#546C90;'>Status Wise Graph </h3>")
+        objSb.Append("<h3 style='color:#546C90; background-color:#ccc;'>Status Wise Graph </h3>")
         objSb.Append("<div id='DivStatus' data-dim='3D'>")
         objSb.Append("</div>")
         objSb.Append("</div>")
@@ -297,7 +297,7 @@ Partial Class CRM_CRMAnalysisReportDept
                         sb.Append("<td ><p>" & HttpUtility.HtmlEncode(row("SGDESC").ToString) & " </p></td> ")
                         sb.Append("<td style='text-align:center;'><p>" & HttpUtility.HtmlEncode(row("CNT").ToString) & " </p></td>")
                         sb.Append("</tr>")
-                        If cnt >= DT.Rows.Count Then
+                        If cnt > DT.Rows.Count Then
                             Exit For
                         End If
                         cnt = cnt + 1

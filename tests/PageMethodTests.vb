@@ -63,9 +63,10 @@ Public Class PageMethodTests
     Public Sub LoadIssueDeptAndLoadDeptGroupCountTheRangeOfTheGivenDates()
         Dim issues = XElement.Parse(CStr(CallPageMethod("LoadIssueDept", ITRange())))
         Assert.Equal("Broken screen 2;No internet 3", String.Join(";", issues.Elements("set").Select(Function(s) s.@name & " " & s.@value)))
-        Dim table = CStr(CType(CallPageMethod("LoadDeptGroup", ITRange()), Dictionary(Of String, Object))("Table"))
-        Dim rows = Regex.Matches(table, "<td ><p>(.*?) </p></td> <td style='text-align:center;'><p>(.*?) </p>").Cast(Of Match)()
+        Dim group = CType(CallPageMethod("LoadDeptGroup", ITRange()), Dictionary(Of String, Object))
+        Dim rows = Regex.Matches(CStr(group("Table")), "<td ><p>(.*?) </p></td> <td style='text-align:center;'><p>(.*?) </p>").Cast(Of Match)()
         Assert.Equal("Hardware 2;Network 3", String.Join(";", rows.Select(Function(m) m.Groups(1).Value & " " & m.Groups(2).Value)))
+        Assert.Equal("2", group("RowsCount"))
     End Sub
 
     <Fact>
