@@ -297,7 +297,7 @@ Partial Class CRM_CRMAnalysisReportDept
                         sb.Append("<td ><p>" & HttpUtility.HtmlEncode(row("SGDESC").ToString) & " </p></td> ")
                         sb.Append("<td style='text-align:center;'><p>" & HttpUtility.HtmlEncode(row("CNT").ToString) & " </p></td>")
                         sb.Append("</tr>")
-                        If cnt > DT.Rows.Count Then
+                        If cnt >= DT.Rows.Count Then
                             Exit For
                         End If
                         cnt = cnt + 1
@@ -309,7 +309,7 @@ Partial Class CRM_CRMAnalysisReportDept
 
             rtn = New Dictionary(Of String, String)
             rtn.Add("Table", sb.ToString)
-            rtn.Add("RowsCount", CStr(cnt - 1))
+            rtn.Add("RowsCount", CStr(DT.Rows.Count))
 
 
         Catch ex As Exception
