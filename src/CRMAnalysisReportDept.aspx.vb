@@ -11,7 +11,7 @@ Partial Class CRM_CRMAnalysisReportDept
         If Not IsPostBack Then
             Dim FrmDt As String = Request.QueryString("FrmDt")
             Dim ToDt As String = Request.QueryString("ToDt")
-            Dim [ctype] As String = Request.QueryString("Type")
+            Dim type As String = Request.QueryString("Type")
             Dim ddlval As String = Request.QueryString("ddlValue")
             hdnFromDt.Value = FrmDt.ToString()
             hdnToDt.Value = ToDt.ToString()
@@ -21,7 +21,7 @@ Partial Class CRM_CRMAnalysisReportDept
             txtDtFrom.Value = objGenFun.GetDateString(Today.AddMonths(-1), "dd/MM/yyyy")
             txtDtTo.Value = objGenFun.GetDateString(Today, "dd/MM/yyyy")
 
-            If [ctype] = "DeptWise" Then
+            If type = "DeptWise" Then
 
                 If ddlval <> "ALL" Then
                     LoadGraph()
@@ -205,7 +205,7 @@ Partial Class CRM_CRMAnalysisReportDept
     Public Shared Function LoadIssueDept(FromDt As String, ToDt As String, Dept As String) As String
         Dim DT As New DataTable
         Dim sb As New StringBuilder
-        Dim dt1 As New CrmBLL
+        Dim objBLL As New CrmBLL
         Dim Rtnval As String
         Dim dtfrom As Date
         Dim dtto As Date
@@ -227,7 +227,7 @@ Partial Class CRM_CRMAnalysisReportDept
             If dtstringto.Trim.Length > 0 Then dtto = Convert.ToDateTime(dtstringto, stringFormat)
             If dtstringto.Trim.Length <= 0 Then objgen.ConvertToDate(ToDt, dtto, "dd/MM/yyyy")
 
-            DT = dt1.GetDeptIssueDetl(dtfrom, dtto, Dept)
+            DT = objBLL.GetDeptIssueDetl(dtfrom, dtto, Dept)
 
             If Not IsNothing(DT) Then
                 If DT.Rows.Count > 0 Then
@@ -258,7 +258,7 @@ Partial Class CRM_CRMAnalysisReportDept
     Public Shared Function LoadDeptGroup(FromDt As String, ToDt As String, Dept As String) As Dictionary(Of String, String)
         Dim DT As New DataTable
         Dim sb As New StringBuilder
-        Dim dt1 As New CrmBLL
+        Dim objBLL As New CrmBLL
         Dim dtfrom As Date
         Dim dtto As Date
         Dim objgen As New GenFunction
@@ -281,7 +281,7 @@ Partial Class CRM_CRMAnalysisReportDept
             If dtstringto.Trim.Length > 0 Then dtto = Convert.ToDateTime(dtstringto, stringFormat)
             If dtstringto.Trim.Length <= 0 Then objgen.ConvertToDate(ToDt, dtto, "dd/MM/yyyy")
 
-            DT = dt1.GetDeptGroupDetl(dtfrom, dtto, Dept)
+            DT = objBLL.GetDeptGroupDetl(dtfrom, dtto, Dept)
 
             If Not IsNothing(DT) Then
                 If DT.Rows.Count > 0 Then
@@ -322,11 +322,11 @@ Partial Class CRM_CRMAnalysisReportDept
 
     Protected Sub hdnbtnsearch_ServerClick(sender As Object, e As EventArgs) Handles hdnbtnsearch.ServerClick
         Dim From As String = Request.QueryString("Page")
-        Dim location As String
-        location = hdnddlvalue.Value
+        Dim ddlval As String
+        ddlval = hdnddlvalue.Value
 
 
-        If location <> "ALL" Then
+        If ddlval <> "ALL" Then
             objGenFun.RunScript(Me, "loadddl('Dept');", True)
             LoadGraph()
             objGenFun.RunScript(Me, "LoadDeptGraph();", True)
@@ -340,16 +340,16 @@ Partial Class CRM_CRMAnalysisReportDept
     <WebMethod()>
     Public Shared Function LoadDDL(type As String, selval As String) As String
         Dim sb As New System.Text.StringBuilder
-        Dim dt As New CrmBLL
-        Dim DT1 As New DataTable
+        Dim objBLL As New CrmBLL
+        Dim DT As New DataTable
         Dim rtn As String
         Dim objgen As New GenFunction
         Try
-            DT1 = dt.Getddl(type)
-            If DT1.Rows.Count > 0 Then
+            DT = objBLL.Getddl(type)
+            If DT.Rows.Count > 0 Then
                 sb.Append("<select id='ddlPopup' runat='server' style='width:100%;'>")
                 sb.Append("<option value='ALL'>ALL</option>")
-                For Each row As DataRow In DT1.Rows
+                For Each row As DataRow In DT.Rows
                     sb.Append("<option value='" & HttpUtility.HtmlAttributeEncode(row("ddlcode").ToString) & "' " & If(row("ddlcode").ToString = selval, "selected='selected'", "") & ">" & HttpUtility.HtmlEncode(row("ddlvalue").ToString) & "</option>")
                 Next
                 sb.Append("</select>")
