@@ -40,7 +40,6 @@ Partial Class CRM_CRMAnalysisReportDept
 
     Public Sub LoadMainGraphDept()
         Dim objSbMain As New StringBuilder
-        objSbMain.Clear()
         objSbMain.Append("<div id='DivMainGraph' class='LGShadow DivDisplay' style='height:500px; margin-top:20px;'>")
         objSbMain.Append("<h3 style='color:#546C90; background-color:#ccc; padding:5px;'>Department wise Graph</h3>")
         objSbMain.Append("<div id='DivDeptAll' data-dim='3D'>")
@@ -51,7 +50,6 @@ Partial Class CRM_CRMAnalysisReportDept
 
     Public Sub LoadGraph()
         Dim objSb As New StringBuilder
-        objSb.Clear()
         objSb.Append("<div id='DivGraph1' class='LGShadow AddDivCRM DivDisplay MRTLATM' style='width:95.5% !important;'>")
         objSb.Append("<h3 style='color:#546C90; background-color:#ccc;'>Status Wise Graph </h3>")
         objSb.Append("<div id='DivStatus' data-dim='3D'>")
@@ -85,13 +83,6 @@ Partial Class CRM_CRMAnalysisReportDept
         Dim dtstrto As String
         Dim Rtnval As String
         Dim objgen As New GenFunction
-
-        Dim sbDrill As New StringBuilder
-        sbCat = New StringBuilder
-        sbdtOpen = New StringBuilder
-        sbdtPend = New StringBuilder
-        sbdtClose = New StringBuilder
-        sbDrill = New StringBuilder
 
         'convert dates
         Dim stringFormat = Globalization.CultureInfo.CreateSpecificCulture("en-GB").DateTimeFormat
@@ -148,11 +139,6 @@ Partial Class CRM_CRMAnalysisReportDept
         Dim dttoo As New Date
         Dim objgen As New GenFunction
         Try
-
-            sbCat = New StringBuilder
-            sbdtOpen = New StringBuilder
-            sbdtPend = New StringBuilder
-            sbdtClose = New StringBuilder
 
             Dim dtstring As String
             Dim dtstringto As String
@@ -213,8 +199,6 @@ Partial Class CRM_CRMAnalysisReportDept
         Dim objgen As New GenFunction
 
         Try
-            dtfrom = New Date
-            dtto = New Date
 
             'convert dates
             Dim stringFormat = Globalization.CultureInfo.CreateSpecificCulture("en-GB").DateTimeFormat
@@ -268,8 +252,6 @@ Partial Class CRM_CRMAnalysisReportDept
 
 
         Try
-            dtfrom = New Date
-            dtto = New Date
             cnt = 1
             Dim stringFormat = Globalization.CultureInfo.CreateSpecificCulture("en-GB").DateTimeFormat
             Dim dtstring, dtstringto As String
@@ -293,7 +275,7 @@ Partial Class CRM_CRMAnalysisReportDept
                     sb.Append("</thead>")
                     For Each row As DataRow In DT.Rows
                         sb.Append("<tr>")
-                        sb.Append("<td align='center'><p>" & CStr(cnt) & "</p> </td>")
+                        sb.Append("<td align='center'><p>" & cnt & "</p> </td>")
                         sb.Append("<td ><p>" & HttpUtility.HtmlEncode(row("SGDESC").ToString) & " </p></td> ")
                         sb.Append("<td style='text-align:center;'><p>" & HttpUtility.HtmlEncode(row("CNT").ToString) & " </p></td>")
                         sb.Append("</tr>")
@@ -321,7 +303,6 @@ Partial Class CRM_CRMAnalysisReportDept
     End Function
 
     Protected Sub hdnbtnsearch_ServerClick(sender As Object, e As EventArgs) Handles hdnbtnsearch.ServerClick
-        Dim From As String = Request.QueryString("Page")
         Dim ddlval As String
         ddlval = hdnddlvalue.Value
 
